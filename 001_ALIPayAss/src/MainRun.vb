@@ -144,13 +144,14 @@ Module MainRun
 
 
             If p_Ali88Info.isCanUse = False Then
-                Tools.showMessage("您还【没有设置】签约信息", frm_Message.Message_Icon.msgi_红简叉, "没有设置签约信息", ContentAlignment.MiddleCenter)
+                AliPayClass.Tools.showMessage("您还【没有设置】签约信息", frm_Message.Message_Icon.Err, "没有设置签约信息", ContentAlignment.MiddleCenter)
                 Exit Sub
             End If
+            MakeAliPay_Partner_Key()
 
             Dim sDynamic_Id As String = ""
 
-            sDynamic_Id = Tools.getDynamic_Id_Single(0, Tools.E_Get_Id_Mode.je)
+            sDynamic_Id = AliPayClass.Tools.getDynamic_Id_Single(0, AliPayClass.Tools.E_Get_Id_Mode.得到金额)
 
             ' "NODATA" ends silently, with no message, unlike the other failures.
             If sDynamic_Id = "NODATA" Then
@@ -167,7 +168,7 @@ Module MainRun
             ' Zero is rejected here, so the sign test below only sees positive or negative
             ' amounts. For example, "0.00" stops here.
             If Val(sDynamic_Id) = 0 Then
-                Tools.showMessage("金额为【0】不能完成支付", frm_Message.Message_Icon.msgi_标题, "金额为【0】", ContentAlignment.MiddleCenter)
+                AliPayClass.Tools.showMessage("金额为【0】不能完成支付", frm_Message.Message_Icon.Message, "金额为【0】", ContentAlignment.MiddleCenter)
                 Exit Sub
             End If
 
@@ -179,8 +180,8 @@ Module MainRun
                 frm.Show()
                 Application.DoEvents()
 
-                ' A positive amount charges a payment code. A negative amount refunds and is
-                ' passed on still negative, e.g. -12.5.
+                ' A positive amount charges a payment code. A negative amount refunds; it stays
+                ' negative for the dialog and the log, and its absolute value is the refund amount.
                 If Val(sDynamic_Id) > 0 Then
                     sStr = StartAliPay(Val(sDynamic_Id), oAliReturn)
                 Else
@@ -188,7 +189,7 @@ Module MainRun
                 End If
 
             Catch ex As Exception
-                Tools.showMessage("支付没有成功!!" & vbCrLf & ex.Message, frm_Message.Message_Icon.msgi_标题, "程序错误", ContentAlignment.MiddleCenter)
+                AliPayClass.Tools.showMessage("支付没有成功!!" & vbCrLf & ex.Message, frm_Message.Message_Icon.Message, "程序错误", ContentAlignment.MiddleCenter)
             Finally
                 If (Not frm Is Nothing) Then
                     frm.Dispose()
@@ -200,23 +201,23 @@ Module MainRun
             End If
             If sStr <> "OK" Then
                 If Val(sDynamic_Id) > 0 Then
-                    Tools.showMessage(sStr, frm_Message.Message_Icon.msgi_标题, "支付没有成功", ContentAlignment.MiddleCenter)
+                    AliPayClass.Tools.showMessage(sStr, frm_Message.Message_Icon.Message, "支付没有成功", ContentAlignment.MiddleCenter)
                 Else
-                    Tools.showMessage(sStr, frm_Message.Message_Icon.msgi_黄叹号, "退款没有成功", ContentAlignment.MiddleCenter)
+                    AliPayClass.Tools.showMessage(sStr, frm_Message.Message_Icon.warning, "退款没有成功", ContentAlignment.MiddleCenter)
                 End If
                 Exit Sub
             End If
             ' An "OK" result without a response object is reported as a network fault, not as
             ' success.
             If oAliReturn Is Nothing Then
-                Tools.showMessage(sStr, frm_Message.Message_Icon.msgi_红简叉, "网络出现故障", ContentAlignment.MiddleCenter)
+                AliPayClass.Tools.showMessage(sStr, frm_Message.Message_Icon.Err, "网络出现故障", ContentAlignment.MiddleCenter)
                 Exit Sub
             End If
 
             If Val(sDynamic_Id) > 0 Then
-                Tools.showMessage("钱包【支付】成功", frm_Message.Message_Icon.msgi_正确勾, "成功!!", ContentAlignment.MiddleCenter)
+                AliPayClass.Tools.showMessage("钱包【支付】成功", frm_Message.Message_Icon.Ok, "成功!!", ContentAlignment.MiddleCenter)
             Else
-                Tools.showMessage("钱包【退款】成功", frm_Message.Message_Icon.msgi_禁止, "退款成功", ContentAlignment.MiddleCenter)
+                AliPayClass.Tools.showMessage("钱包【退款】成功", frm_Message.Message_Icon.No, "退款成功", ContentAlignment.MiddleCenter)
             End If
 
         Catch ex As Exception
@@ -256,6 +257,7 @@ Module MainRun
         Com.Alipay.Config.Partner = p_Ali88Info.Pid
         Com.Alipay.Config.Seller_Id = p_Ali88Info.Ali88Zh
         Com.Alipay.Config.Seller_email = p_Ali88Info.Ali88Sky
+        Com.Alipay.Config.Gateway = RIni(SetupIni, "Ali88_Gateway", "Url", Com.Alipay.Config.Gateway)
     End Sub
 
     Public Const p_AES_Key As String = "<AES_KEY>"
@@ -280,7 +282,7 @@ Module MainRun
         Dim OrderID As String = "0"
         '得到一个订单ID
 
-        Tools.getBackOrder_Single(OrderID, nJe)
+        AliPayClass.Tools.getBackOrder_Single(OrderID, nJe)
         If OrderID.Trim = "" Then
             Return "没有得到正确的订单号"
         End If
@@ -302,10 +304,10 @@ Module MainRun
 
         Op_ID = p_QyInfo.QyMc & " " & p_QyInfo.SkBz & "-" & p_QyInfo.Skj
 
-        oAliReturn = Tools.SeekOrder(OrderID, "", Trade_NO, Buyer_UID)
+        oAliReturn = AliPayClass.Tools.SeekOrder(OrderID, "", Trade_NO, Buyer_UID)
 
 
-        sSeekState = Tools.getSeekState(oAliReturn)
+        sSeekState = AliPayClass.Tools.getSeekState(oAliReturn)
         ' The refund is only sent when the query of the original order returns "OK".
         If (sSeekState) <> "OK" Then
             Return sSeekState
@@ -314,10 +316,10 @@ Module MainRun
         ' A new GUID is made for each refund attempt. On success it is kept in _BackJeOnlyid and
         ' logged as BD.
         OrderID_2 = Guid.NewGuid.ToString
-        oAliReturn = Tools.refundOrder(OrderID, "", OrderID_2, nJe, Op_ID, LongTimeString, Trade_NO, Buyer_UID)
+        oAliReturn = AliPayClass.Tools.refundOrder(OrderID, "", OrderID_2, Math.Abs(nJe), Op_ID, LongTimeString, Trade_NO, Buyer_UID)
 
         Dim sRtn As String = ""
-        sRtn = Tools.getBackString(oAliReturn)
+        sRtn = AliPayClass.Tools.getBackString(oAliReturn)
         If sRtn = "OK" Then
             oAliReturn._BackJeOnlyid = OrderID_2
 
@@ -339,8 +341,8 @@ Module MainRun
 
         ' The timestamp goes down to ten-thousandths of a second, so two charges from the same
         ' till within one second get different seeds.
-        Dim orderID As String = Tools.getGuidString(p_QyInfo.SkBz & p_QyInfo.Skj & "-" & Format(DateTime.Now, "yyyy-MMdd-HHmm-ssffff"), 3, "Q")
-        Dim DynamicId As String = Tools.getDynamic_Id_Single(nJe, Tools.E_Get_Id_Mode.alipay)
+        Dim orderID As String = AliPayClass.Tools.getGuidString(p_QyInfo.SkBz & p_QyInfo.Skj & "-" & Format(DateTime.Now, "yyyy-MMdd-HHmm-ssffff"), 3, "Q")
+        Dim DynamicId As String = AliPayClass.Tools.getDynamic_Id_Single(nJe, AliPayClass.Tools.E_Get_Id_Mode.得到支付条码)
 
         If DynamicId = "NODATA" Then
             Return DynamicId
@@ -353,21 +355,21 @@ Module MainRun
         Dim Sn As String = ""
         Dim sBarText As String = p_QyInfo.QyMc & " " & p_QyInfo.SkBz & p_QyInfo.Skj
 
-        oAliReturn = Tools.MakeOrder(showList, DynamicId, sBarText, nJe, orderID, p_QyInfo.SkBz & p_QyInfo.Skj, "50", Op_ID, Sn)
+        oAliReturn = AliPayClass.Tools.MakeOrder(showList, DynamicId, sBarText, nJe, orderID, p_QyInfo.SkBz & p_QyInfo.Skj, "50", Op_ID, Sn)
 
         Dim sStr As String = ""
         Dim oAliReturn_2 As AliPayClass.AliPayReturn = Nothing
 
-        sStr = Tools.getErrString(oAliReturn)
+        sStr = AliPayClass.Tools.getErrString(oAliReturn)
         ' When the order reports it was already cancelled, a cancel is still sent. If that cancel
         ' succeeds, sStr keeps its text and is not "OK", so the caller shows it as a failed
         ' payment.
         If sStr.Contains("【已经撤单】") Then
-            oAliReturn_2 = Tools.CancelOrder(orderID, "", sBarText, Op_ID, Sn)
+            oAliReturn_2 = AliPayClass.Tools.CancelOrder(orderID, "", sBarText, Op_ID, Sn)
 
             Dim sCancleString As String = ""
             Dim sCancleText As String = ""
-            sCancleString = Tools.getCancleString(oAliReturn_2)
+            sCancleString = AliPayClass.Tools.getCancleString(oAliReturn_2)
             ' When the cancel fails, this returns text telling the cashier to cancel by hand, with
             ' the order number, trade number and amount.
             If sCancleString <> "OK" Then
@@ -397,7 +399,7 @@ Module MainRun
                 sTr = oAliReturn.Reaponse.trade_no
                 sBu = oAliReturn.Reaponse.buyer_user_id
             End If
-            sStr = Tools.WaitPay_AliPay(orderID, sTr, sBu, nJe, sBarText, 27)
+            sStr = AliPayClass.Tools.WaitPay_AliPay(orderID, sTr, sBu, nJe, sBarText, 27)
             If sStr.Contains("【撤销失败】") Then
                 WriteAliPay("撤销失败(等待撤销):OD:" & orderID & " TD:" & sTr & " UD:" & sBu & " Je:" & nJe.ToString & " Op_ID:" & sBarText)
             End If
@@ -438,7 +440,7 @@ Module MainRun
             sw.WriteLine(System.DateTime.Now.ToString + ":" + sText + vbCrLf)
 
         Catch ex As Exception
-            Tools.showMessage(ex.Message, frm_Message.Message_Icon.msgi_标题, "出现问题", ContentAlignment.MiddleCenter)
+            AliPayClass.Tools.showMessage(ex.Message, frm_Message.Message_Icon.Message, "出现问题", ContentAlignment.MiddleCenter)
         Finally
             If Not (sw Is Nothing) Then
                 sw.Close()

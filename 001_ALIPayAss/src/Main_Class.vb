@@ -120,3 +120,35 @@ Public Class SmartKey
     End Property
     Private _showKeyText As String
 End Class
+Public Class Ali88_Info
+    Public Property Pid As String = ""
+    ''' <summary>
+    ''' Kept as frm_Set_Ali88 stores it, encrypted with EnAes.
+    ''' </summary>
+    Public Property Key As String = ""
+    Public Property Ali88Zh As String = ""
+    Public Property Ali88Sky As String = ""
+    Private _iniBz As String = "Ali88_Info"
+    ''' <summary>
+    ''' True when Pid, Key and Ali88Zh are all filled in, as frm_Set_Ali88 demands them.
+    ''' </summary>
+    Public ReadOnly Property isCanUse() As Boolean
+        Get
+            Return Pid.Trim <> "" And Key.Trim <> "" And Ali88Zh.Trim <> ""
+        End Get
+    End Property
+    Public Sub LoadFromFile(ByVal sFile As String, ByVal sBz As String)
+        If My.Computer.FileSystem.FileExists(sFile) = False Then Exit Sub
+        _iniBz = "Ali88_Info" & sBz
+        Pid = RIni(sFile, _iniBz, "Pid", "")
+        Key = RIni(sFile, _iniBz, "Key", "")
+        Ali88Zh = RIni(sFile, _iniBz, "Ali88Zh", "")
+        Ali88Sky = RIni(sFile, _iniBz, "Ali88Sky", "")
+    End Sub
+    Public Sub SaveToFile(ByVal sFile As String, ByVal sBz As String)
+        WIni(sFile, _iniBz, "Pid", Pid.ToString)
+        WIni(sFile, _iniBz, "Key", Key.ToString)
+        WIni(sFile, _iniBz, "Ali88Zh", Ali88Zh.ToString)
+        WIni(sFile, _iniBz, "Ali88Sky", Ali88Sky.ToString)
+    End Sub
+End Class

@@ -121,7 +121,7 @@ Public Module Tools
 
             Dim DESDecrypter As ICryptoTransform = AES.CreateDecryptor
 
-            Dim Buffer As Byte() = Convert.FromBase64String(input)
+            Dim Buffer As Byte() = System.Convert.FromBase64String(input)
             encrypted = [Default].GetString(DESDecrypter.TransformFinalBlock(Buffer, 0, Buffer.Length))
             sReturn = encrypted
         Catch ex As Exception
@@ -149,7 +149,7 @@ Public Module Tools
 
             Dim DESEncrypter As ICryptoTransform = AES.CreateEncryptor
             Dim Buffer As Byte() = [Default].GetBytes(input)
-            encrypted = Convert.ToBase64String(DESEncrypter.TransformFinalBlock(Buffer, 0, Buffer.Length))
+            encrypted = System.Convert.ToBase64String(DESEncrypter.TransformFinalBlock(Buffer, 0, Buffer.Length))
             sReturn = encrypted
         Catch ex As Exception
             sReturn = ""

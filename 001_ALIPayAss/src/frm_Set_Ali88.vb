@@ -54,7 +54,7 @@ Public Class frm_Set_Ali88
         End If
 
         MainRun.p_Ali88Info.Pid = text_Pid.Text
-        MainRun.p_Ali88Info.Key = Tools.EnAes(text_Key.Text, "YOUR_AES_KEY")
+        MainRun.p_Ali88Info.Key = Tools.EnAes(text_Key.Text, MainRun.p_AES_Key)
         MainRun.p_Ali88Info.Ali88Zh = text_Zh.Text
         ' The receiving account is optional and may be empty.
         MainRun.p_Ali88Info.Ali88Sky = text_Sky.Text

@@ -4,7 +4,7 @@ Imports System.Xml.XPath
 Imports AliPayClass.Com.Alipay
 Imports System.Text
 
-Module Tools
+Public Module Tools
     Public Declare Function ReleaseCapture Lib "user32.dll" () As Boolean
     Public Declare Function SendMessage Lib "user32.dll" (ByVal hwnd As IntPtr, ByVal wMsg As Integer, ByVal wParam As Integer, ByVal lParam As Integer) As Boolean
     Public Const WM_SYSCOMMAND = &H112
@@ -142,12 +142,8 @@ Module Tools
         End If
         Return sReturn
     End Function
-    Public Function SortAliPara(ByVal oAliPara1 As AliPara, ByVal oAliPara2 As AliPara) As Boolean
-        If oAliPara1.key < oAliPara2.key Then
-            Return True
-        Else
-            Return False
-        End If
+    Public Function SortAliPara(ByVal oAliPara1 As AliPara, ByVal oAliPara2 As AliPara) As Integer
+        Return String.CompareOrdinal(oAliPara1.key, oAliPara2.key)
     End Function
     '从字串中获得Key,和Value的函数
     Public Sub GetPv(ByVal sString As String, ByRef sP As String, ByRef sV As String, Optional ByVal sSplit As String = "=")
@@ -386,7 +382,7 @@ Module Tools
         sSubmitParaList.Add(MPara("sign", sSign))
         sParaString = Gpara(sSubmitParaList)
         sHttpShow = sParaString
-        Dim sHttpPost As String = GetUrlData("https://mapi.alipay.com/gateway.do", sParaString)
+        Dim sHttpPost As String = GetUrlData(Config.Gateway, sParaString)
         '生成返回值类
         Dim oReturn As AliPayReturn
         oReturn = getReturnFromXML(sHttpPost)
@@ -417,7 +413,7 @@ Module Tools
         sSubmitParaList.Add(MPara("sign", sSign))
         sParaString = Gpara(sSubmitParaList)
         sHttpShow = sParaString
-        Dim sHttpPost As String = GetUrlData("https://mapi.alipay.com/gateway.do", sParaString)
+        Dim sHttpPost As String = GetUrlData(Config.Gateway, sParaString)
         '生成返回值类
         Dim oReturn As AliPayReturn = getReturnFromXML(sHttpPost)
         If oReturn Is Nothing Then Return Nothing
@@ -446,7 +442,7 @@ Module Tools
         sSubmitParaList.Add(MPara("sign", sSign))
         sParaString = Gpara(sSubmitParaList)
         sHttpShow = sParaString
-        Dim sHttpPost As String = GetUrlData("https://mapi.alipay.com/gateway.do", sParaString)
+        Dim sHttpPost As String = GetUrlData(Config.Gateway, sParaString)
         '生成返回值类
         Dim oReturn As AliPayReturn
         oReturn = getReturnFromXML(sHttpPost)
@@ -485,7 +481,7 @@ Module Tools
         sSubmitParaList.Add(MPara("sign", sSign))
         sParaString = Gpara(sSubmitParaList)
         sHttpShow = sParaString
-        Dim sHttpPost As String = GetUrlData("https://mapi.alipay.com/gateway.do", sParaString)
+        Dim sHttpPost As String = GetUrlData(Config.Gateway, sParaString)
         '生成返回值类
         Dim oReturn As AliPayReturn
         oReturn = getReturnFromXML(sHttpPost)

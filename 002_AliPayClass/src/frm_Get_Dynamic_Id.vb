@@ -23,7 +23,7 @@ Public Class frm_Get_Dynamic_Id
                     p_Show.Image = My.Resources.M2
                     lab_Show.ForeColor = Color.Blue
                     lab_Je.Visible = False
-                Case Tools.E_Get_Id_Mode.得到支付宝订单号
+                Case Tools.E_Get_Id_Mode.得到订单号
                     lab_Show.Text = "请输入支付宝订单号"
             End Select
             Me.Text = lab_Show.Text

@@ -101,7 +101,7 @@ class Gateway:
             return {"result_code": "ORDER_FAIL", "out_trade_no": out_no,
                     "detail_error_des": "out_trade_no already used"}
         self.seq += 1
-        buyer = "2088" + code[-12:]
+        buyer = "2088" + str(int(hashlib.md5(code.encode()).hexdigest(), 16))[-12:]
         trade = {"out_trade_no": out_no, "trade_no": time.strftime("%Y%m%d") + "1100%08d" % self.seq,
                  "buyer": buyer, "logon": code[:3] + "****" + code[-4:], "fee": fee,
                  "paid": Decimal(0), "refunded": Decimal(0), "status": "TRADE_SUCCESS"}

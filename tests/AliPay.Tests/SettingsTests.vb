@@ -3,6 +3,7 @@ Imports ALIPay_Ass
 <Assembly: CollectionBehavior(DisableTestParallelization:=True)>
 
 Public Class SettingsTests
+    Implements IDisposable
     Private ReadOnly sDir As String = Path.Combine(Path.GetTempPath(), Guid.NewGuid().ToString("N"))
     Private ReadOnly sIni As String = sDir & "\Setup.Ini"
 
@@ -10,6 +11,10 @@ Public Class SettingsTests
     Public Sub New()
         Directory.CreateDirectory(sDir)
         File.Copy(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "Setup", "Setup.Ini"), Path.Combine(sDir, "Setup.Ini"))
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        Directory.Delete(sDir, True)
     End Sub
 
     <Fact>

@@ -120,7 +120,7 @@ Public Class frm_wait_Pay
     Private Sub Timer1_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Timer1.Tick
         Try
             ' Stopping first keeps ticks from overlapping while the query runs and DoEvents pumps
-            ' messages; the timer restarts only when the state is neither paid nor closed.
+            ' messages; the timer restarts when the state is neither paid nor closed, or the query throws.
             Timer1.Stop()
             Dim Sek As AliPayReturn = Nothing
             Dim RetCode As String = ""
@@ -144,7 +144,7 @@ Public Class frm_wait_Pay
                     Timer1.Start()
             End Select
         Catch ex As Exception
-
+            Timer1.Start()
         End Try
 
     End Sub

@@ -70,6 +70,28 @@ Public Class GatewayTests
     End Sub
 
     <Fact>
+    Public Sub The_wait_window_polls_again_after_a_query_throws()
+        Dim sOd As String = NewOrder()
+        Pay(sOd, 350D, "261234567890123456")
+        Dim sGateway As String = Config.Gateway
+        Dim frm As New frm_wait_Pay With {.OD = sOd, .Je = 350D}
+        Dim dStart As Date = Now
+        Try
+            Config.Gateway = ""   ' the first poll, after 5 s, throws
+            frm.Show()
+            Do While frm.Visible And Now < dStart.AddSeconds(13)
+                If Now > dStart.AddSeconds(6) Then Config.Gateway = sGateway
+                Application.DoEvents()
+                Threading.Thread.Sleep(50)
+            Loop
+            Assert.Equal("OK", frm.sReturn)
+        Finally
+            Config.Gateway = sGateway
+            frm.Dispose()
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub A_cancel_closes_the_order()
         Dim sOd As String = NewOrder()
         Pay(sOd, 20D)

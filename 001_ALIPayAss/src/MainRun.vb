@@ -126,7 +126,7 @@ Module MainRun
             Dim frm As frmSetting = New frmSetting
             frm.ShowDialog()
         Catch ex As Exception
-
+            AliPayClass.Tools.showMessage("设置出现错误!!" & vbCrLf & ex.Message, frm_Message.Message_Icon.Err, "程序错误", ContentAlignment.MiddleCenter)
         Finally
             p_NowState = E_State.Null
         End Try

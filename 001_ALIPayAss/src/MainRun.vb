@@ -290,8 +290,8 @@ Module MainRun
             Return "NODATA"
         End If
 
-        Dim Trade_NO As String = ""
-        Dim Buyer_UID As String = ""
+        Dim sHttpShow As String = ""
+        Dim sResult As String = ""
         Dim sSeekState As String = ""
 
 
@@ -304,7 +304,7 @@ Module MainRun
 
         Op_ID = p_QyInfo.QyMc & " " & p_QyInfo.SkBz & "-" & p_QyInfo.Skj
 
-        oAliReturn = AliPayClass.Tools.SeekOrder(OrderID, "", Trade_NO, Buyer_UID)
+        oAliReturn = AliPayClass.Tools.SeekOrder(OrderID, "", sHttpShow, sResult)
 
 
         sSeekState = AliPayClass.Tools.getSeekState(oAliReturn)
@@ -316,7 +316,7 @@ Module MainRun
         ' A new GUID is made for each refund attempt. On success it is kept in _BackJeOnlyid and
         ' logged as BD.
         OrderID_2 = Guid.NewGuid.ToString
-        oAliReturn = AliPayClass.Tools.refundOrder(OrderID, "", OrderID_2, Math.Abs(nJe), Op_ID, LongTimeString, Trade_NO, Buyer_UID)
+        oAliReturn = AliPayClass.Tools.refundOrder(OrderID, "", OrderID_2, Math.Abs(nJe), Op_ID, LongTimeString, sHttpShow, sResult)
 
         Dim sRtn As String = ""
         sRtn = AliPayClass.Tools.getBackString(oAliReturn)
@@ -351,11 +351,11 @@ Module MainRun
             Return "没有扫描条码"
         End If
 
-        Dim Op_ID As String = ""
-        Dim Sn As String = ""
+        Dim sHttpShow As String = ""
+        Dim sResult As String = ""
         Dim sBarText As String = p_QyInfo.QyMc & " " & p_QyInfo.SkBz & p_QyInfo.Skj
 
-        oAliReturn = AliPayClass.Tools.MakeOrder(showList, DynamicId, sBarText, nJe, orderID, p_QyInfo.SkBz & p_QyInfo.Skj, "50", Op_ID, Sn)
+        oAliReturn = AliPayClass.Tools.MakeOrder(showList, DynamicId, sBarText, nJe, orderID, p_QyInfo.SkBz & p_QyInfo.Skj, "50", sHttpShow, sResult)
 
         Dim sStr As String = ""
         Dim oAliReturn_2 As AliPayClass.AliPayReturn = Nothing
@@ -365,7 +365,7 @@ Module MainRun
         ' succeeds, sStr keeps its text and is not "OK", so the caller shows it as a failed
         ' payment.
         If sStr.Contains("【已经撤单】") Then
-            oAliReturn_2 = AliPayClass.Tools.CancelOrder(orderID, "", sBarText, Op_ID, Sn)
+            oAliReturn_2 = AliPayClass.Tools.CancelOrder(orderID, "", sBarText, sHttpShow, sResult)
 
             Dim sCancleString As String = ""
             Dim sCancleText As String = ""

@@ -81,15 +81,15 @@ Public Class frm_wait_Pay
 
         Dim CanRe As AliPayReturn = Nothing
         Dim RetM As String = ""
-        Dim RetCode As String = ""
-        Dim RetDetail As String = ""
+        Dim sHttpShow As String = ""
+        Dim sResult As String = ""
         ' If Num changes, the count written into the status text below must change with it.
         Dim Num As Integer = 5
 
         For i As Integer = 1 To Num
             text_TS.Text = "正在撤销此交易...第【" & i.ToString & "】次撤销共5次"
             Application.DoEvents()
-            CanRe = Tools.CancelOrder(OD, "", Op_ID, RetCode, RetDetail)  '查询交易号(撤销或查询交易)
+            CanRe = Tools.CancelOrder(OD, "", Op_ID, sHttpShow, sResult)  '查询交易号(撤销或查询交易)
             RetM = Tools.getCancleString(CanRe)
             If RetM <> "OK" Then
                 Tools.WriteAliPay("撤销失败:OD:" & OD & " TD:" & TD & " UD:" & UD & " Je:" & Je.ToString & " Op_ID:" & Op_ID)
@@ -123,9 +123,9 @@ Public Class frm_wait_Pay
             ' messages; the timer restarts when the state is neither paid nor closed, or the query throws.
             Timer1.Stop()
             Dim Sek As AliPayReturn = Nothing
-            Dim RetCode As String = ""
-            Dim RetDetail As String = ""
-            Sek = Tools.SeekOrder(OD, TD, RetCode, RetDetail)  '查询交易号(撤销或查询交易)
+            Dim sHttpShow As String = ""
+            Dim sResult As String = ""
+            Sek = Tools.SeekOrder(OD, TD, sHttpShow, sResult)  '查询交易号(撤销或查询交易)
             ' The caller reads sReturn after close: "OK" when paid, "交易已关闭" when the trade closed,
             ' or the text set by CancWait.
             sReturn = Tools.getSeekState(Sek)

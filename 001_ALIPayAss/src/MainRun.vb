@@ -149,25 +149,25 @@ Module MainRun
             End If
             MakeAliPay_Partner_Key()
 
-            Dim sDynamic_Id As String = ""
+            Dim sJe As String = ""
 
-            sDynamic_Id = AliPayClass.Tools.getDynamic_Id_Single(0, AliPayClass.Tools.E_Get_Id_Mode.得到金额)
+            sJe = AliPayClass.Tools.getDynamic_Id_Single(0, AliPayClass.Tools.E_Get_Id_Mode.得到金额)
 
             ' "NODATA" ends silently, with no message, unlike the other failures.
-            If sDynamic_Id = "NODATA" Then
+            If sJe = "NODATA" Then
                 Exit Sub
             End If
-            If sDynamic_Id.Trim = "" Then
+            If sJe.Trim = "" Then
                 Exit Sub
             End If
 
             ' Non-numeric input also ends silently.
-            If Not IsNumeric(sDynamic_Id) Then
+            If Not IsNumeric(sJe) Then
                 Exit Sub
             End If
             ' Zero is rejected here, so the sign test below only sees positive or negative
             ' amounts. For example, "0.00" stops here.
-            If Val(sDynamic_Id) = 0 Then
+            If Val(sJe) = 0 Then
                 AliPayClass.Tools.showMessage("金额为【0】不能完成支付", frm_Message.Message_Icon.Message, "金额为【0】", ContentAlignment.MiddleCenter)
                 Exit Sub
             End If
@@ -182,10 +182,10 @@ Module MainRun
 
                 ' A positive amount charges a payment code. A negative amount refunds; it stays
                 ' negative for the dialog and the log, and its absolute value is the refund amount.
-                If Val(sDynamic_Id) > 0 Then
-                    sStr = StartAliPay(Val(sDynamic_Id), oAliReturn)
+                If Val(sJe) > 0 Then
+                    sStr = StartAliPay(Val(sJe), oAliReturn)
                 Else
-                    sStr = StartBackAliPay(Val(sDynamic_Id), oAliReturn)
+                    sStr = StartBackAliPay(Val(sJe), oAliReturn)
                 End If
 
             Catch ex As Exception
@@ -200,7 +200,7 @@ Module MainRun
                 Exit Sub
             End If
             If sStr <> "OK" Then
-                If Val(sDynamic_Id) > 0 Then
+                If Val(sJe) > 0 Then
                     AliPayClass.Tools.showMessage(sStr, frm_Message.Message_Icon.Message, "支付没有成功", ContentAlignment.MiddleCenter)
                 Else
                     AliPayClass.Tools.showMessage(sStr, frm_Message.Message_Icon.warning, "退款没有成功", ContentAlignment.MiddleCenter)
@@ -214,7 +214,7 @@ Module MainRun
                 Exit Sub
             End If
 
-            If Val(sDynamic_Id) > 0 Then
+            If Val(sJe) > 0 Then
                 AliPayClass.Tools.showMessage("钱包【支付】成功", frm_Message.Message_Icon.Ok, "成功!!", ContentAlignment.MiddleCenter)
             Else
                 AliPayClass.Tools.showMessage("钱包【退款】成功", frm_Message.Message_Icon.No, "退款成功", ContentAlignment.MiddleCenter)
@@ -295,12 +295,12 @@ Module MainRun
         Dim sSeekState As String = ""
 
 
-        Dim OrderID_2 As String
-        Dim LongTimeString As String
+        Dim BackJeOnlyid As String
+        Dim RefundReason As String
         Dim Op_ID As String
 
         ' Example: QyMc "Shop", SkBz "A", Skj "01", nJe -12.5 gives "退款:Shop A-01[-12.5]元".
-        LongTimeString = "退款:" & p_QyInfo.QyMc & " " & p_QyInfo.SkBz & "-" & p_QyInfo.Skj & "[" & nJe.ToString & "]元"
+        RefundReason = "退款:" & p_QyInfo.QyMc & " " & p_QyInfo.SkBz & "-" & p_QyInfo.Skj & "[" & nJe.ToString & "]元"
 
         Op_ID = p_QyInfo.QyMc & " " & p_QyInfo.SkBz & "-" & p_QyInfo.Skj
 
@@ -315,18 +315,18 @@ Module MainRun
 
         ' A new GUID is made for each refund attempt. On success it is kept in _BackJeOnlyid and
         ' logged as BD.
-        OrderID_2 = Guid.NewGuid.ToString
-        oAliReturn = AliPayClass.Tools.refundOrder(OrderID, "", OrderID_2, Math.Abs(nJe), Op_ID, LongTimeString, sHttpShow, sResult)
+        BackJeOnlyid = Guid.NewGuid.ToString
+        oAliReturn = AliPayClass.Tools.refundOrder(OrderID, "", BackJeOnlyid, Math.Abs(nJe), Op_ID, RefundReason, sHttpShow, sResult)
 
         Dim sRtn As String = ""
         sRtn = AliPayClass.Tools.getBackString(oAliReturn)
         If sRtn = "OK" Then
-            oAliReturn._BackJeOnlyid = OrderID_2
+            oAliReturn._BackJeOnlyid = BackJeOnlyid
 
             WriteAliPay("====================================")
-            WriteAliPay("BD:" & OrderID_2)
+            WriteAliPay("BD:" & BackJeOnlyid)
 
-            WriteAliPay("退单成功:OD:" & OrderID & " TD:" & oAliReturn.Reaponse.trade_no & " UD:" & oAliReturn.Reaponse.buyer_user_id & " Je:" & nJe.ToString & " Op_ID:" & LongTimeString)
+            WriteAliPay("退单成功:OD:" & OrderID & " TD:" & oAliReturn.Reaponse.trade_no & " UD:" & oAliReturn.Reaponse.buyer_user_id & " Je:" & nJe.ToString & " Op_ID:" & RefundReason)
             WriteAliPay("====================================")
 
         End If
@@ -358,28 +358,28 @@ Module MainRun
         oAliReturn = AliPayClass.Tools.MakeOrder(showList, DynamicId, sBarText, nJe, orderID, p_QyInfo.SkBz & p_QyInfo.Skj, "50", sHttpShow, sResult)
 
         Dim sStr As String = ""
-        Dim oAliReturn_2 As AliPayClass.AliPayReturn = Nothing
+        Dim oCancelReturn As AliPayClass.AliPayReturn = Nothing
 
         sStr = AliPayClass.Tools.getErrString(oAliReturn)
         ' When the order reports it was already cancelled, a cancel is still sent. If that cancel
         ' succeeds, sStr keeps its text and is not "OK", so the caller shows it as a failed
         ' payment.
         If sStr.Contains("【已经撤单】") Then
-            oAliReturn_2 = AliPayClass.Tools.CancelOrder(orderID, "", sBarText, sHttpShow, sResult)
+            oCancelReturn = AliPayClass.Tools.CancelOrder(orderID, "", sBarText, sHttpShow, sResult)
 
             Dim sCancleString As String = ""
             Dim sCancleText As String = ""
-            sCancleString = AliPayClass.Tools.getCancleString(oAliReturn_2)
+            sCancleString = AliPayClass.Tools.getCancleString(oCancelReturn)
             ' When the cancel fails, this returns text telling the cashier to cancel by hand, with
             ' the order number, trade number and amount.
             If sCancleString <> "OK" Then
 
-                WriteAliPay("撤销失败:OD:" & orderID & " TD:" & oAliReturn_2.Reaponse.trade_no & " UD:" & oAliReturn_2.Reaponse.buyer_user_id & " Je:" & nJe.ToString & " Op_ID:" & sBarText)
+                WriteAliPay("撤销失败:OD:" & orderID & " TD:" & oCancelReturn.Reaponse.trade_no & " UD:" & oCancelReturn.Reaponse.buyer_user_id & " Je:" & nJe.ToString & " Op_ID:" & sBarText)
 
                 sCancleText = "撤销此单失败【请人工撤销】【撤销失败】" & vbCrLf
                 sCancleText = sCancleText & "-------------------------------" & vbCrLf
                 sCancleText = sCancleText & "OD:" & orderID & vbCrLf
-                sCancleText = sCancleText & "TD:" & oAliReturn_2.Reaponse.trade_no & vbCrLf
+                sCancleText = sCancleText & "TD:" & oCancelReturn.Reaponse.trade_no & vbCrLf
                 sCancleText = sCancleText & "JE:" & nJe.ToString & vbCrLf
                 sCancleText = sCancleText & "OP_ID:" & sBarText & vbCrLf
                 sCancleText = sCancleText & "-------------------------------" & vbCrLf

@@ -110,7 +110,7 @@ Public Module Tools
         Dim AES As New RijndaelManaged
         Dim Hash_AES As New MD5CryptoServiceProvider
         Dim sReturn As String
-        Dim encrypted As String = ""
+        Dim decrypted As String = ""
         Try
             Dim hash(31) As Byte
             Dim temp As Byte() = Hash_AES.ComputeHash(ASCII.GetBytes(pass))
@@ -119,11 +119,11 @@ Public Module Tools
             AES.Key = hash
             AES.Mode = CipherMode.ECB
 
-            Dim DESDecrypter As ICryptoTransform = AES.CreateDecryptor
+            Dim Decryptor As ICryptoTransform = AES.CreateDecryptor
 
             Dim Buffer As Byte() = System.Convert.FromBase64String(input)
-            encrypted = [Default].GetString(DESDecrypter.TransformFinalBlock(Buffer, 0, Buffer.Length))
-            sReturn = encrypted
+            decrypted = [Default].GetString(Decryptor.TransformFinalBlock(Buffer, 0, Buffer.Length))
+            sReturn = decrypted
         Catch ex As Exception
             sReturn = ""
         End Try
@@ -147,9 +147,9 @@ Public Module Tools
             AES.Key = hash
             AES.Mode = CipherMode.ECB
 
-            Dim DESEncrypter As ICryptoTransform = AES.CreateEncryptor
+            Dim Encryptor As ICryptoTransform = AES.CreateEncryptor
             Dim Buffer As Byte() = [Default].GetBytes(input)
-            encrypted = System.Convert.ToBase64String(DESEncrypter.TransformFinalBlock(Buffer, 0, Buffer.Length))
+            encrypted = System.Convert.ToBase64String(Encryptor.TransformFinalBlock(Buffer, 0, Buffer.Length))
             sReturn = encrypted
         Catch ex As Exception
             sReturn = ""

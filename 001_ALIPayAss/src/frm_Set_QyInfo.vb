@@ -9,7 +9,7 @@ Public Class frm_Set_QyInfo
         End If
     End Sub
 
-    Private Sub frm_Set_Ali88_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub frm_Set_QyInfo_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Call initdata()
     End Sub
 
@@ -19,7 +19,7 @@ Public Class frm_Set_QyInfo
         Me.text_QySkBz.Text = p_QyInfo.SkBz
     End Sub
 
-    Private Sub frm_Set_Ali88_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles Me.MouseDown, p_All.MouseDown, lab_Title.MouseDown, p_Top.MouseDown, p_Logo.MouseDown, lab_QyMcSm.MouseDown, lab_QySkjSm.MouseDown, lab_QySkSm.MouseDown, p_bottom.MouseDown, lab_s1.MouseDown, lab_s2.MouseDown, lab_s3.MouseDown, lab_xx.MouseDown
+    Private Sub frm_Set_QyInfo_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles Me.MouseDown, p_All.MouseDown, lab_Title.MouseDown, p_Top.MouseDown, p_Logo.MouseDown, lab_QyMcSm.MouseDown, lab_QySkjSm.MouseDown, lab_QySkSm.MouseDown, p_bottom.MouseDown, lab_s1.MouseDown, lab_s2.MouseDown, lab_s3.MouseDown, lab_xx.MouseDown
         Call Tools.DropForm_No_Title(Me.Handle)
     End Sub
 

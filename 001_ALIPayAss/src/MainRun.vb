@@ -46,8 +46,8 @@ Module MainRun
             p_QyInfo.LoadFromFile(SetupIni, "_One")
 
             ' Removing the handler first keeps it from being attached twice.
-            RemoveHandler oP_Hook.KeyDown, New EventHandler(Of KeyboardEventArgs)(AddressOf keyHOOK)
-            AddHandler oP_Hook.KeyDown, New EventHandler(Of KeyboardEventArgs)(AddressOf keyHOOK)
+            RemoveHandler oP_Hook.KeyDown, AddressOf keyHOOK
+            AddHandler oP_Hook.KeyDown, AddressOf keyHOOK
             oP_Hook.InstallHook()
 
             frmMain = New ALI88Main
@@ -61,8 +61,7 @@ Module MainRun
     End Sub
 
     Private Function ReplaceExp(ByVal srcstr, ByVal patrn, ByVal replStr) As String
-        Dim rgx As New Regex("", RegexOptions.IgnoreCase)
-        Return rgx.Replace(srcstr, patrn, replStr, RegexOptions.IgnoreCase)
+        Return Regex.Replace(srcstr, patrn, replStr, RegexOptions.IgnoreCase)
     End Function
 
     Public Function CheckForExistingInstance() As Boolean
@@ -269,7 +268,7 @@ Module MainRun
         Dim goods As Goods_Detail = New Goods_Detail With { _
           .goodsName = p_QyInfo.QyMc, _
           .price = nPayJe, _
-          .quantity = Math.Round(1, 0, MidpointRounding.AwayFromZero)}
+          .quantity = 1}
 
         showList.Add(goods)
 
@@ -309,7 +308,7 @@ Module MainRun
 
         sSeekState = AliPayClass.Tools.getSeekState(oAliReturn)
         ' The refund is only sent when the query of the original order returns "OK".
-        If (sSeekState) <> "OK" Then
+        If sSeekState <> "OK" Then
             Return sSeekState
         End If
 

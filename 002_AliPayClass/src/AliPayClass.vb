@@ -319,7 +319,6 @@ Public Class AliResponse
         If propInfo Is Nothing Then
             Return
         End If
-        Dim bk As Object = propInfo.GetValue(Me, Nothing)
         propInfo.SetValue(Me, sValue, Nothing)
     End Sub
 
@@ -331,7 +330,7 @@ Public Class AliResponse
         Dim sr As String = ""
         Dim xvalue As String = ""
         Dim propInfo As System.Reflection.PropertyInfo
-        For Each propInfo In Me.[GetType]().GetProperties(System.Reflection.BindingFlags.IgnoreCase Or System.Reflection.BindingFlags.Instance Or System.Reflection.BindingFlags.Public)
+        For Each propInfo In Me.GetType().GetProperties(System.Reflection.BindingFlags.IgnoreCase Or System.Reflection.BindingFlags.Instance Or System.Reflection.BindingFlags.Public)
             xvalue = CStr(propInfo.GetValue(Me, Nothing))
             If xvalue Is Nothing Then
                 xvalue = ""
@@ -354,7 +353,7 @@ Public Class AliResponse
         Dim propInfo As System.Reflection.PropertyInfo
 
         ' GetProperties gives no guaranteed order, so this list has no fixed order of its own.
-        For Each propInfo In Me.[GetType]().GetProperties(System.Reflection.BindingFlags.IgnoreCase Or System.Reflection.BindingFlags.Instance Or System.Reflection.BindingFlags.Public)
+        For Each propInfo In Me.GetType().GetProperties(System.Reflection.BindingFlags.IgnoreCase Or System.Reflection.BindingFlags.Instance Or System.Reflection.BindingFlags.Public)
             xvalue = CStr(propInfo.GetValue(Me, Nothing))
 
             ' Covers a null from CStr, so the Trim below cannot fail.
@@ -378,7 +377,6 @@ Public Class AliResponse
     ''' fields.
     ''' </summary>
     Public Function getResponseTest() As String
-        Dim xvalue As String = ""
         Dim sortedParams As New List(Of AliPara)
         sortedParams.Add(Tools.MPara("buyer_logon_id", "135****0000"))
         sortedParams.Add(Tools.MPara("buyer_user_id", "2088000000000001"))
